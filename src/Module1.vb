@@ -69,7 +69,7 @@ Module Module1
         Dim SaveFileDialog1 As New SaveFileDialog
         Dim sFilePath As String
         Dim shtFirst As Integer
-        Dim oWriter As IO.StreamWriter
+        Dim oWriter As IO.StreamWriter = Nothing
         Dim lvItem As ListViewItem
         Dim sLine As String = ""
         Dim sHeader As String = ""
@@ -106,8 +106,15 @@ Module Module1
                     oWriter.Close()
                 Catch
                     ' Any failure creating or writing the file is shown as a message instead of
-                    ' reaching the caller.
+                    ' reaching the caller, and a file left open is closed.
                     MsgBox(Err.Description)
+                    If oWriter IsNot Nothing Then
+                        Try
+                            oWriter.Close()
+                        Catch
+                            ' Writing what is left fails as before, and that failure was just shown.
+                        End Try
+                    End If
                 End Try
             End If
         End If
