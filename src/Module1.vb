@@ -88,16 +88,16 @@ Module Module1
                         ' Spaces are removed from each caption (IP Address becomes IPAddress),
                         ' which is quoted and followed by a comma; DropChar strips the final
                         ' comma.
-                        sHeader = sHeader & sQuote & Replace(CType(lst.Columns(shtFirst), ColumnHeader).Text, " ", "", 1, -1, CompareMethod.Binary) & qSeparator
+                        sHeader = sHeader & sQuote & Replace(lst.Columns(shtFirst).Text, " ", "", 1, -1, CompareMethod.Binary) & qSeparator
                     Next
                     oWriter.Write(DropChar(sHeader, 1) & ControlChars.CrLf)
                     sHeader = ""
 
                     For Each lvItem In lst.Items
-                        For shtFirst = 0 To CType(lvItem, ListViewItem).SubItems.Count - 1
+                        For shtFirst = 0 To lvItem.SubItems.Count - 1
                             ' Numeric text is written bare and anything else quoted, so a blank
                             ' host name becomes an empty quoted field.
-                            sLine = sLine & CStr(IIf(IsNumeric(CType(lvItem, ListViewItem).SubItems(shtFirst).Text), CType(lvItem, ListViewItem).SubItems(shtFirst).Text & ",", sQuote & CType(lvItem, ListViewItem).SubItems(shtFirst).Text & qSeparator))
+                            sLine = sLine & CStr(IIf(IsNumeric(lvItem.SubItems(shtFirst).Text), lvItem.SubItems(shtFirst).Text & ",", sQuote & lvItem.SubItems(shtFirst).Text & qSeparator))
                         Next
                         oWriter.Write(DropChar(sLine, 1) & ControlChars.CrLf)
                         sLine = ""

@@ -69,7 +69,7 @@ Public Shared Function SendARP(ByVal DestIP As UInteger, _
             macAddrLen = macAddr.Length
             ' A source of 0 leaves the choice of interface to the system. A nonzero return leaves
             ' slot 2 empty.
-            Dim ret = SendARP(DestAddress.Address, CType(0, UInteger), macAddr, macAddrLen)
+            Dim ret = SendARP(DestAddress.Address, 0, macAddr, macAddrLen)
             If ret <> 0 Then
                 x(2) = ""
             Else
