@@ -68,7 +68,7 @@ Module Module1
     Public Sub SaveContentsToFile(ByRef lst As ListView, ByVal Filename As String)
         Dim SaveFileDialog1 As New SaveFileDialog
         Dim sFilePath As String
-        Dim shtFirst As Integer
+        Dim iColumn As Integer
         Dim oWriter As IO.StreamWriter = Nothing
         Dim lvItem As ListViewItem
         Dim sLine As String = ""
@@ -84,20 +84,20 @@ Module Module1
                 Try
                     oWriter = New System.IO.StreamWriter(sFilePath)
 
-                    For shtFirst = 0 To lst.Columns.Count - 1
+                    For iColumn = 0 To lst.Columns.Count - 1
                         ' Spaces are removed from each caption (IP Address becomes IPAddress),
                         ' which is quoted and followed by a comma; DropChar strips the final
                         ' comma.
-                        sHeader = sHeader & sQuote & Replace(lst.Columns(shtFirst).Text, " ", "", 1, -1, CompareMethod.Binary) & qSeparator
+                        sHeader = sHeader & sQuote & Replace(lst.Columns(iColumn).Text, " ", "", 1, -1, CompareMethod.Binary) & qSeparator
                     Next
                     oWriter.Write(DropChar(sHeader, 1) & ControlChars.CrLf)
                     sHeader = ""
 
                     For Each lvItem In lst.Items
-                        For shtFirst = 0 To lvItem.SubItems.Count - 1
+                        For iColumn = 0 To lvItem.SubItems.Count - 1
                             ' Numeric text is written bare and anything else quoted, so a blank
                             ' host name becomes an empty quoted field.
-                            sLine = sLine & CStr(IIf(IsNumeric(lvItem.SubItems(shtFirst).Text), lvItem.SubItems(shtFirst).Text & ",", sQuote & lvItem.SubItems(shtFirst).Text & qSeparator))
+                            sLine = sLine & CStr(IIf(IsNumeric(lvItem.SubItems(iColumn).Text), lvItem.SubItems(iColumn).Text & ",", sQuote & lvItem.SubItems(iColumn).Text & qSeparator))
                         Next
                         oWriter.Write(DropChar(sLine, 1) & ControlChars.CrLf)
                         sLine = ""
