@@ -44,7 +44,7 @@ Public Class frmResolveSingle
             ' MAC.
             newListItem.SubItems.Add(sDnsName)
             newListItem.SubItems.Add(sMac)
-            Dim itemAdded As ListViewItem = Me.lstView.Items.Add(newListItem)
+            Me.lstView.Items.Add(newListItem)
 
         End If
     End Sub
