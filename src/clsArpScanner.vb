@@ -49,7 +49,7 @@ Public Shared Function SendARP(ByVal DestIP As UInteger, _
     End Enum
     Enum Languages As Short
         LANG_NEUTRAL = &H0
-        UBLANG_DEFAULT = &H1
+        SUBLANG_DEFAULT = &H1
     End Enum
 
     Function ResolveMac(ByVal DestAddress As IPAddress, Optional ByVal SrcAddress As IPAddress = Nothing) As String()
